@@ -36,20 +36,20 @@ namespace RBF2021
         internal System.Windows.Forms.Label Label_Status;
         
         /// <summary>
-        /// All paths and the FTP target are fixed here. tempzipdir must end with a backslash
-        /// because file names are appended directly to it.
+        /// The FTP host and the paths come from the settings; the credentials are fixed here.
+        /// tempzipdir must end with a separator because file names are appended directly to it.
         /// </summary>
         public RBF2021()
         {
             sRtn_Status = "";
-            gHost = "203.0.113.10";
+            gHost = My.MySettings.Default.FtpHost;
             gftpusername = "upload-user@ftp-host.example";
             gftppassword = "<FTP_PASSWORD>";
             File2Zip_Path = "";
             File2Zip_NameExt = "";
             File2Zip_Name = "";
-            tempzipdir = "C:\\prileto11\\ZipTempDir\\"; // Temp dir for Zip Uploads
-            MainDir = "C:\\prileto11\\";  // Base directory for the zip file
+            tempzipdir = My.MySettings.Default.TempZipDir; // Temp dir for Zip Uploads
+            MainDir = My.MySettings.Default.MainDir;  // Base directory for the zip file
             InitializeComponent();
         }
 

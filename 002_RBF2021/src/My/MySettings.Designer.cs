@@ -33,5 +33,29 @@ namespace RBF2021.My {
                 return defaultInstance;
             }
         }
+        
+        [global::System.Configuration.ApplicationScopedSettingAttribute()]
+        [global::System.Configuration.DefaultSettingValueAttribute("203.0.113.10")]
+        public string FtpHost {
+            get {
+                return ((string)(this["FtpHost"]));
+            }
+        }
+
+        [global::System.Configuration.ApplicationScopedSettingAttribute()]
+        [global::System.Configuration.DefaultSettingValueAttribute("C:\\prileto11\\ZipTempDir\\")]
+        public string TempZipDir {
+            get {
+                return ((string)(this["TempZipDir"]));
+            }
+        }
+
+        [global::System.Configuration.ApplicationScopedSettingAttribute()]
+        [global::System.Configuration.DefaultSettingValueAttribute("C:\\prileto11\\")]
+        public string MainDir {
+            get {
+                return ((string)(this["MainDir"]));
+            }
+        }
     }
 }
