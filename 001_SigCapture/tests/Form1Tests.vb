@@ -60,6 +60,7 @@ Public Class Form1Tests
                 Dim box = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) Not TypeOf f Is SigCapture.Form1)
                 If box Is Nothing Then Return
                 timer.Stop()
+                ' Mono's message box keeps its text in this field; an input box has none.
                 Dim field = box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                 If field IsNot Nothing Then message = CStr(field.GetValue(box))
                 If answer IsNot Nothing Then box.Controls.OfType(Of TextBox)().Single().Text = answer
@@ -116,6 +117,7 @@ Public Class Form1Tests
             Sub()
                 SignOnPad()
                 Button("cmdClose").PerformClick()
+                Assert.True(form.IsDisposed)
                 Using saved = Image.FromFile(target)
                     Assert.Equal(Imaging.ImageFormat.Jpeg.Guid, saved.RawFormat.Guid)
                     Assert.Equal(New Size(500, 150), saved.Size)
@@ -130,6 +132,7 @@ Public Class Form1Tests
                 SignOnPad()
                 Button("cmdClear").PerformClick()
                 Button("cmdClose").PerformClick()
+                Assert.True(form.IsDisposed)
                 Assert.False(File.Exists(target))
             End Sub)
     End Sub
