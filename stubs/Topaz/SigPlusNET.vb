@@ -55,13 +55,9 @@ Namespace Topaz
             Return image
         End Function
 
-        ''' <summary>"0" when nothing was drawn, else a checksum of the strokes' points.</summary>
+        ''' <summary>"0" when nothing was drawn, else the number of points in the strokes.</summary>
         Public Function GetSigReceiptAscii() As String
-            Dim sum As Long = 0
-            For Each p In strokes.SelectMany(Function(stroke) stroke)
-                sum = (sum * 31 + p.X * 1000 + p.Y + 1) Mod 1000000007
-            Next
-            Return sum.ToString()
+            Return strokes.Sum(Function(stroke) stroke.Count).ToString()
         End Function
 
         Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
