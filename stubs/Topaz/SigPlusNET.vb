@@ -62,7 +62,10 @@ Namespace Topaz
 
         Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
             MyBase.OnMouseDown(e)
-            If tabletState = 1 Then strokes.Add(New List(Of Point) From {e.Location})
+            If tabletState = 1 Then
+                strokes.Add(New List(Of Point) From {e.Location})
+                Invalidate()
+            End If
         End Sub
 
         Protected Overrides Sub OnMouseMove(e As MouseEventArgs)
