@@ -13,7 +13,7 @@ using Xunit;
 /// <summary>A local FTP server (Debian's python3-pyftpdlib) that takes the form's credentials.</summary>
 public sealed class FtpServer : IDisposable
 {
-    public readonly string Root = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName;
+    public readonly string Root = RBF2021Tests.NewFolder();
     public readonly int Port;
     private readonly Process server;
 
@@ -55,7 +55,7 @@ public class RBF2021Tests : IClassFixture<FtpServer>, IDisposable
 
     public void Dispose() => form.Close();
 
-    private static string NewFolder() => Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName;
+    internal static string NewFolder() => Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName;
 
     /// <summary>Picks a new file of that name in the file dialog; gives its path.</summary>
     private string ChooseFile(string name)
