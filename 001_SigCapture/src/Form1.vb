@@ -24,6 +24,8 @@ Public Class Form1
         If sigStr = "0" Then
         Else
             Try
+                ' The target's folder, which a command-line path may name before it exists
+                Directory.CreateDirectory(Path.GetDirectoryName(Path.GetFullPath(gSaveFile)))
                 'save the jpg 
                 sigDraw.Save(gSaveFile, Imaging.ImageFormat.Jpeg)
             Catch
@@ -63,13 +65,16 @@ Public Class Form1
 
     ''' <summary>
     ''' The new folder is stored for later runs; gSaveFile keeps the folder chosen at load.
+    ''' A cancelled prompt changes nothing.
     ''' </summary>
     Private Sub SetSaveLocationToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SetSaveLocationToolStripMenuItem.Click
         gSaveLoc = My.Settings.SigPath
         If gSaveLoc = "" Then
             gSaveLoc = "c:\parcs11\sig\"
         End If
-        gSaveLoc = InputBox("Enter save folder 'c:\parcs11\sig\' :", "Set Signature Save Folder", gSaveLoc)
+        Dim folder As String = InputBox("Enter save folder 'c:\parcs11\sig\' :", "Set Signature Save Folder", gSaveLoc)
+        If folder = "" Then Exit Sub
+        gSaveLoc = folder
         My.Settings.SigPath = gSaveLoc
         My.Settings.Save()
     End Sub
@@ -87,9 +92,8 @@ Public Class Form1
             gSaveLoc = "c:\parcs11\sig\"
             gSaveFile = "c:\parcs11\sig\" & datStr & ".jpg"
         Else
-            ' The folder is joined without a separator, so a saved path must end in a backslash;
-            ' names are unique only per second.
-            gSaveFile = gSaveLoc & datStr & ".jpg"
+            ' Names are unique only per second.
+            gSaveFile = Path.Combine(gSaveLoc, datStr & ".jpg")
         End If
 
         Dim strParams() As String = System.Environment.GetCommandLineArgs()

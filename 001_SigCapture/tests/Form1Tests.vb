@@ -51,8 +51,8 @@ Public Class Form1Tests
         menuItem.DropDownItems(item).PerformClick()
     End Sub
 
-    ''' <summary>Answers the next box that opens, typing the answer if given; gives its message.</summary>
-    Private Function AnswerBox(Optional answer As String = Nothing) As Func(Of String)
+    ''' <summary>Answers the next box that opens, typing the answer if given, or cancels it; gives its message.</summary>
+    Private Function AnswerBox(Optional answer As String = Nothing, Optional cancel As Boolean = False) As Func(Of String)
         Dim message As String = Nothing
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick,
@@ -64,7 +64,7 @@ Public Class Form1Tests
                 Dim field = box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                 If field IsNot Nothing Then message = CStr(field.GetValue(box))
                 If answer IsNot Nothing Then box.Controls.OfType(Of TextBox)().Single().Text = answer
-                box.AcceptButton.PerformClick()
+                If cancel Then box.CancelButton.PerformClick() Else box.AcceptButton.PerformClick()
             End Sub
         timer.Start()
         Return Function() message
@@ -159,6 +159,9 @@ Public Class Form1Tests
                 Assert.False(Directory.Exists(folder))
                 form = New SigCapture.Form1()
                 form.Show()
+                ' A cancelled prompt keeps the saved folder.
+                AnswerBox(cancel:=True)
+                ClickMenu("FileToolStripMenuItem", "SetSaveLocationToolStripMenuItem")
                 Button("cmdClose").PerformClick()
                 Assert.True(Directory.Exists(folder))
             End Sub)
