@@ -36,15 +36,15 @@ namespace RBF2021
         internal System.Windows.Forms.Label Label_Status;
         
         /// <summary>
-        /// The FTP host and the paths come from the settings; the credentials are fixed here.
+        /// The FTP host, its credentials and the paths come from the settings.
         /// tempzipdir must end with a separator because file names are appended directly to it.
         /// </summary>
         public RBF2021()
         {
             sRtn_Status = "";
             gHost = My.MySettings.Default.FtpHost;
-            gftpusername = "upload-user@ftp-host.example";
-            gftppassword = "<FTP_PASSWORD>";
+            gftpusername = My.MySettings.Default.FtpUser;
+            gftppassword = My.MySettings.Default.FtpPassword;
             File2Zip_Path = "";
             File2Zip_NameExt = "";
             File2Zip_Name = "";

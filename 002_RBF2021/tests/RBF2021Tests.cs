@@ -10,7 +10,7 @@ using System.Threading;
 using System.Windows.Forms;
 using Xunit;
 
-/// <summary>A local FTP server (Debian's python3-pyftpdlib) that takes the form's credentials.</summary>
+/// <summary>A local FTP server (Debian's python3-pyftpdlib) with credentials other than the shipped ones.</summary>
 public sealed class FtpServer : IDisposable
 {
     public readonly string Root = RBF2021Tests.NewFolder();
@@ -24,7 +24,7 @@ public sealed class FtpServer : IDisposable
         Port = ((IPEndPoint)listener.LocalEndpoint).Port;
         listener.Stop();
         server = Process.Start(new ProcessStartInfo("/usr/bin/python3",
-            $"-m pyftpdlib -i 127.0.0.1 -p {Port} -w -u upload-user@ftp-host.example -P \"<FTP_PASSWORD>\" -d \"{Root}\"") { UseShellExecute = false });
+            $"-m pyftpdlib -i 127.0.0.1 -p {Port} -w -u tester -P secret -d \"{Root}\"") { UseShellExecute = false });
         for (var tries = 0; ; tries++)
         {
             try { using (new TcpClient("127.0.0.1", Port)) return; }
@@ -47,6 +47,8 @@ public class RBF2021Tests : IClassFixture<FtpServer>, IDisposable
         this.ftp = ftp;
         var settings = RBF2021.My.MySettings.Default;
         settings["FtpHost"] = "127.0.0.1:" + ftp.Port;
+        settings["FtpUser"] = "tester";
+        settings["FtpPassword"] = "secret";
         settings["MainDir"] = mainDir;
         settings["TempZipDir"] = mainDir + "ZipTempDir" + Path.DirectorySeparatorChar;
         form = new RBF2021.RBF2021();

@@ -43,6 +43,22 @@ namespace RBF2021.My {
         }
 
         [global::System.Configuration.ApplicationScopedSettingAttribute()]
+        [global::System.Configuration.DefaultSettingValueAttribute("upload-user@ftp-host.example")]
+        public string FtpUser {
+            get {
+                return ((string)(this["FtpUser"]));
+            }
+        }
+
+        [global::System.Configuration.ApplicationScopedSettingAttribute()]
+        [global::System.Configuration.DefaultSettingValueAttribute("<FTP_PASSWORD>")]
+        public string FtpPassword {
+            get {
+                return ((string)(this["FtpPassword"]));
+            }
+        }
+
+        [global::System.Configuration.ApplicationScopedSettingAttribute()]
         [global::System.Configuration.DefaultSettingValueAttribute("C:\\prileto11\\ZipTempDir\\")]
         public string TempZipDir {
             get {
