@@ -62,7 +62,8 @@ namespace RBF2021
             OpenFileDialog1.Filter = "All Files|*.*";
             // The dialog opens in MainDir, the same base folder where the archive is written.
             OpenFileDialog1.InitialDirectory = Convert.ToString(MainDir);
-            OpenFileDialog1.ShowDialog();
+            // A cancelled dialog keeps what was chosen before, if anything.
+            if (OpenFileDialog1.ShowDialog() != DialogResult.OK) return;
             LocalFileName_F.Text = OpenFileDialog1.FileName;
             // This field drives both the copy source and the empty check in Button_Upload_Click.
             File2Zip_Path = LocalFileName_F.Text;  // local File Path Name
@@ -107,7 +108,10 @@ namespace RBF2021
             Directory.CreateDirectory(tempzipdir);
             // Copy the actual file from the Select File Dir the the Temp dir
             File.Copy(File2Zip_Path, tempzipdir + File2Zip_NameExt);
-            // Create the Zip File in the Base Dir
+            // Create the Zip File in the Base Dir, in place of one left by an earlier failed run,
+            // unless that is the chosen file itself
+            var ZipPath = Convert.ToString(Operators.ConcatenateObject(Operators.ConcatenateObject(MainDir, File2Zip_Name), ".zip"));
+            if (!string.Equals(Path.GetFullPath(ZipPath), Path.GetFullPath(File2Zip_Path), StringComparison.OrdinalIgnoreCase)) File.Delete(ZipPath);
             ZipFile.CreateFromDirectory(tempzipdir, Convert.ToString(Operators.ConcatenateObject(Operators.ConcatenateObject(MainDir, File2Zip_Name), ".zip")));
             Label_Status.Text = "Zip Completed";
             // Clean out the good file in the Temp dir for zipped file
@@ -124,9 +128,9 @@ namespace RBF2021
                 return;
             }
 
-            // This gives 14 digits with hh as the 12-hour clock. It makes repeated uploads of the
+            // This gives 14 digits with HH as the 24-hour clock. It makes repeated uploads of the
             // same file get distinct remote names.
-            DateTimeNow = DateAndTime.Now.ToString("yyyyMMddhhmmss");
+            DateTimeNow = DateAndTime.Now.ToString("yyyyMMddHHmmss");
             // The FTP path for the upload
             string sFtpPath = "ftp://" + gHost + "/" + File2Zip_Name + '_' + DateTimeNow + ".zip";
 

@@ -59,8 +59,8 @@ public class RBF2021Tests : IClassFixture<FtpServer>, IDisposable
 
     internal static string NewFolder() => Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName;
 
-    /// <summary>Picks a new file of that name in the file dialog; gives its path.</summary>
-    private string ChooseFile(string name)
+    /// <summary>Picks a new file of that name in the file dialog, or cancels it; gives its path.</summary>
+    private string ChooseFile(string name, bool cancel = false)
     {
         var path = Path.Combine(NewFolder(), name);
         File.WriteAllText(path, "content of " + name);
@@ -71,7 +71,7 @@ public class RBF2021Tests : IClassFixture<FtpServer>, IDisposable
             if (dialog == null) return;
             timer.Stop();
             dialog.Controls.OfType<ComboBox>().Single(c => c.DropDownStyle == ComboBoxStyle.DropDown).Text = path;
-            dialog.AcceptButton.PerformClick();
+            (cancel ? dialog.CancelButton : dialog.AcceptButton).PerformClick();
         };
         timer.Start();
         form.Button_File.PerformClick();
@@ -120,6 +120,11 @@ public class RBF2021Tests : IClassFixture<FtpServer>, IDisposable
         form.Button_Upload.PerformClick();
         Assert.Equal("File Required", form.Label_Status.Text);
         Assert.True(form.Button_Upload.Visible);
+        ChooseFile("cancelled.txt", cancel: true);
+        form.Button_Upload.PerformClick();
+        Assert.Equal("", form.LocalFileName_F.Text);
+        Assert.Equal("File Required", form.Label_Status.Text);
+        Assert.True(form.Button_Upload.Visible);
     }
 
     [Fact]
@@ -132,6 +137,16 @@ public class RBF2021Tests : IClassFixture<FtpServer>, IDisposable
             Assert.Equal("content of report.v2.txt", entry.ReadToEnd());
         Assert.False(File.Exists(mainDir + "report.zip"));
         Assert.Equal("Completed - Close App", form.Label_Status.Text);
+    }
+
+    [Fact]
+    public void ArchiveLeftByAnEarlierRunIsReplaced()
+    {
+        File.WriteAllText(mainDir + "data.zip", "left over");
+        ChooseFile("data.txt");
+        form.Button_Upload.PerformClick();
+        using (var zip = ZipFile.OpenRead(UploadedAs("data")))
+            Assert.Equal("data.txt", zip.Entries.Single().FullName);
     }
 
     [Fact]
