@@ -112,7 +112,7 @@ namespace RBF2021
             // unless that is the chosen file itself
             var ZipPath = Convert.ToString(Operators.ConcatenateObject(Operators.ConcatenateObject(MainDir, File2Zip_Name), ".zip"));
             if (!string.Equals(Path.GetFullPath(ZipPath), Path.GetFullPath(File2Zip_Path), StringComparison.OrdinalIgnoreCase)) File.Delete(ZipPath);
-            ZipFile.CreateFromDirectory(tempzipdir, Convert.ToString(Operators.ConcatenateObject(Operators.ConcatenateObject(MainDir, File2Zip_Name), ".zip")));
+            ZipFile.CreateFromDirectory(tempzipdir, ZipPath);
             Label_Status.Text = "Zip Completed";
             // Clean out the good file in the Temp dir for zipped file
             var TempDir2 = new DirectoryInfo(tempzipdir);
