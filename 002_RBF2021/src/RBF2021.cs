@@ -26,7 +26,7 @@ namespace RBF2021
         private string File2Zip_Name;
 // Temp dir for Zip
         private string tempzipdir;
-        Object MainDir; // Temp Global
+        string MainDir; // Temp Global
 
         private System.ComponentModel.IContainer components;
         internal System.Windows.Forms.OpenFileDialog OpenFileDialog1;
@@ -61,7 +61,7 @@ namespace RBF2021
             OpenFileDialog1.Multiselect = false;
             OpenFileDialog1.Filter = "All Files|*.*";
             // The dialog opens in MainDir, the same base folder where the archive is written.
-            OpenFileDialog1.InitialDirectory = Convert.ToString(MainDir);
+            OpenFileDialog1.InitialDirectory = MainDir;
             // A cancelled dialog keeps what was chosen before, if anything.
             if (OpenFileDialog1.ShowDialog() != DialogResult.OK) return;
             LocalFileName_F.Text = OpenFileDialog1.FileName;
@@ -110,7 +110,7 @@ namespace RBF2021
             File.Copy(File2Zip_Path, tempzipdir + File2Zip_NameExt);
             // Create the Zip File in the Base Dir, in place of one left by an earlier failed run,
             // unless that is the chosen file itself
-            var ZipPath = Convert.ToString(Operators.ConcatenateObject(Operators.ConcatenateObject(MainDir, File2Zip_Name), ".zip"));
+            var ZipPath = MainDir + File2Zip_Name + ".zip";
             if (!string.Equals(Path.GetFullPath(ZipPath), Path.GetFullPath(File2Zip_Path), StringComparison.OrdinalIgnoreCase)) File.Delete(ZipPath);
             ZipFile.CreateFromDirectory(tempzipdir, ZipPath);
             Label_Status.Text = "Zip Completed";
@@ -140,7 +140,7 @@ namespace RBF2021
             // Type of FTP is Upload
             ftpwebrequest.Method = WebRequestMethods.Ftp.UploadFile;
             // Create the full path for the local zip file and put it in a variable
-            var FullPath = Convert.ToString(Operators.ConcatenateObject(Operators.ConcatenateObject(MainDir, File2Zip_Name), ".zip"));
+            var FullPath = MainDir + File2Zip_Name + ".zip";
             // Read the file
             byte[] bytes = File.ReadAllBytes(FullPath);
             // UploadFile
@@ -155,7 +155,7 @@ namespace RBF2021
             LocalFileName_F.Text = "";
 
             // Delete the Zip File in the Base Dir
-            File.Delete(Convert.ToString(Operators.ConcatenateObject(Operators.ConcatenateObject(MainDir, File2Zip_Name), ".zip")));
+            File.Delete(MainDir + File2Zip_Name + ".zip");
             // The local archive under MainDir is removed only after the upload stream is closed.
             // The upload itself reads from an in-memory copy of the file.
             Label_Status.Text = "Completed - Close App";
