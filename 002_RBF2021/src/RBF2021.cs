@@ -79,7 +79,7 @@ namespace RBF2021
 
         private void Button_Upload_Click(System.Object eventSender, System.EventArgs eventArgs)
         {
-            if (Operators.CompareString(File2Zip_Path, "", false) == 0)
+            if (File2Zip_Path == "")
             {
                 Label_Status.Text = "File Required";
                 // This returns before the button is hidden, so the user can pick a file and try
