@@ -69,11 +69,11 @@ namespace RBF2021
             File2Zip_Path = LocalFileName_F.Text;  // local File Path Name
             File2Zip_NameExt = Path.GetFileName(File2Zip_Path);  // Just the file name and the extension
             // Get just the name of the file without an extension 
-            var k = Strings.InStr(File2Zip_NameExt, ".") - 1;
-            // InStr is 1-based and returns 0 when there is no dot, so k is the index before the
-            // first dot, or -1 with no dot. For "report.v2.txt", k is 6 and the name is "report".
-            // For "README", k is -1 and the whole name is kept.
-            File2Zip_Name = k < 0 ? File2Zip_NameExt : Strings.Mid(File2Zip_NameExt, 1, k);
+            var dotIndex = Strings.InStr(File2Zip_NameExt, ".") - 1;
+            // InStr is 1-based and returns 0 when there is no dot, so dotIndex is the first dot's
+            // 0-based index, or -1 with no dot. For "report.v2.txt", dotIndex is 6 and the name is
+            // "report". For "README", dotIndex is -1 and the whole name is kept.
+            File2Zip_Name = dotIndex < 0 ? File2Zip_NameExt : Strings.Mid(File2Zip_NameExt, 1, dotIndex);
             
         }
 
