@@ -139,10 +139,8 @@ namespace RBF2021
             ftpwebrequest.Credentials = new NetworkCredential(gftpusername, gftppassword);
             // Type of FTP is Upload
             ftpwebrequest.Method = WebRequestMethods.Ftp.UploadFile;
-            // Create the full path for the local zip file and put it in a variable
-            var FullPath = MainDir + File2Zip_Name + ".zip";
             // Read the file
-            byte[] bytes = File.ReadAllBytes(FullPath);
+            byte[] bytes = File.ReadAllBytes(ZipPath);
             // UploadFile
             var output = ftpwebrequest.GetRequestStream();
             // Put it into a Stream
@@ -155,7 +153,7 @@ namespace RBF2021
             LocalFileName_F.Text = "";
 
             // Delete the Zip File in the Base Dir
-            File.Delete(MainDir + File2Zip_Name + ".zip");
+            File.Delete(ZipPath);
             // The local archive under MainDir is removed only after the upload stream is closed.
             // The upload itself reads from an in-memory copy of the file.
             Label_Status.Text = "Completed - Close App";
